@@ -219,8 +219,13 @@ Public Class Form1
     End Sub
 
     Private Sub ADD_LOG(m As String)
-        ' The newest message goes at the top.
-        TxtLog.Text = m & vbCrLf & TxtLog.Text
+        ' ProsesUtama logs from BW's thread; the text box is written on the form's thread.
+        If InvokeRequired Then
+            Invoke(New Action(Of String)(AddressOf ADD_LOG), m)
+        Else
+            ' The newest message goes at the top.
+            TxtLog.Text = m & vbCrLf & TxtLog.Text
+        End If
     End Sub
 
     Private Sub BW_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles BW.DoWork
