@@ -87,28 +87,31 @@ Public Class Form1
     Sub ProsesUtama()
 
         For i = 0 To (DGV1.Rows.Count - 1)
-            Dim old_id As String = DGV1.Rows(i).Cells("OldID").Value
-            Dim new_id As String = DGV1.Rows(i).Cells("NewID").Value
+            ' This runs on BW's thread, so the grid and the bar are read and written on the form's thread.
+            Dim row_index As Integer = i
+            Dim old_id As String = Invoke(Function() DGV1.Rows(row_index).Cells("OldID").Value)
+            Dim new_id As String = Invoke(Function() DGV1.Rows(row_index).Cells("NewID").Value)
 
-            PB1.Value += 1
+            Invoke(Sub() PB1.Value += 1)
 
             ' Rows are skipped when the ID is unchanged or the new ID is not a positive number. An
             ' empty cell gives 0.
             If Not old_id = new_id And Val(new_id) > 0 Then
-                DGV1.Rows(i).DefaultCellStyle.BackColor = Color.Lime
+                Invoke(Sub() DGV1.Rows(row_index).DefaultCellStyle.BackColor = Color.Lime)
 
                 ADD_LOG("---Changing ID from " & old_id & " to " & new_id & "---")
                 ADD_LOG("")
 
                 'RENAME TEXTURE FILES
+                ' A file belongs to the team whose ID is the first number in its name, leading zeros
+                ' aside, so a longer ID that holds the old one is not matched; only that number is replaced.
+                Dim SIPattern As String = "^(\D*0*)" & Regex.Escape(old_id) & "(?!\d)"
                 For ii = 0 To (TextureList.Count - 1)
                     Dim SIDefault = Path.GetFileName(TextureList(ii))
 
-                    ' This is a substring match, and Replace changes every occurrence of the old
-                    ' ID in the file name.
-                    If SIDefault.Contains(old_id) Then
+                    If Regex.IsMatch(SIDefault, SIPattern) Then
 
-                        Dim SINew As String = Replace(SIDefault, old_id, new_id)
+                        Dim SINew As String = Regex.Replace(SIDefault, SIPattern, "${1}" & new_id)
                         RenameFILE(TextureList(ii), SINew)
                         ADD_LOG("[rename dds_tex] " & SIDefault & " --> " & SINew)
                         Threading.Thread.Sleep(50)
@@ -133,7 +136,7 @@ Public Class Form1
 
                     ADD_LOG("[Rewrite Config] " & Path.GetFileName(filename))
 
-                    Dim SINew As String = Replace(Path.GetFileName(filename), old_id, new_id)
+                    Dim SINew As String = Regex.Replace(Path.GetFileName(filename), SIPattern, "${1}" & new_id)
 
 
                     RenameFILE(filename, SINew)
@@ -215,6 +218,8 @@ Public Class Form1
         ' ProsesUtama adds one per row, skipped rows included, so the bar ends full.
         PB1.Value = 0
         PB1.Maximum = DGV1.Rows.Count
+        ' A second run cannot start on the busy BW; ReLoad enables the button again when it ends.
+        BtnChange.Enabled = False
         BW.RunWorkerAsync()
     End Sub
 
@@ -233,7 +238,8 @@ Public Class Form1
     End Sub
 
     Private Sub BW_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BW.RunWorkerCompleted
-        ADD_LOG("+++ DONE +++")
+        ' An error stops ProsesUtama half-way; it is logged in place of DONE.
+        ADD_LOG(If(e.Error Is Nothing, "+++ DONE +++", "+++ STOPPED: " & e.Error.Message & " +++"))
         ' The files and folders now have new names, so the grid and TextureList are built again
         ' from disk.
         ReLoad()

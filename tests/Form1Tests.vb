@@ -34,6 +34,19 @@ Public Class Form1Tests
         Next
     End Sub
 
+    ' Clicks CHANGE twice, as an impatient user would, and waits until BW has ended and the grid is
+    ' loaded again. Handle checks are on, as under a debugger, so a control touched from BW's thread throws.
+    Sub RunChange(form As Form1)
+        Control.CheckForIllegalCrossThreadCalls = True
+        form.Show()
+        form.BtnChange.PerformClick()
+        form.BtnChange.PerformClick()
+        Dim until = Date.Now.AddSeconds(30)
+        Do Until form.TxtLog.Text.StartsWith("Files Loaded." & vbCrLf & "+++ ") OrElse Date.Now > until
+            Application.DoEvents()
+        Loop
+    End Sub
+
     <Fact>
     Sub LoadListsPositiveTeamFolders()
         Directory.CreateDirectory(Path.Combine(TeamDir, "abc"))
@@ -46,18 +59,18 @@ Public Class Form1Tests
 
     <Fact>
     Sub ChangeRenamesTexturesConfigsAndFolders()
-        Using form = LoadKits("101", "202", "303")
+        ' 1101 holds 101, and 1 stands in every name again after the "p".
+        Using form = LoadKits("1", "101", "202", "303", "1101")
+            SetNewID(form, "1", "5")
             SetNewID(form, "101", "111")
             SetNewID(form, "202", "222")
-            form.Show()
-            form.BtnChange.PerformClick()
-            Dim until = Date.Now.AddSeconds(30)
-            Do Until form.TxtLog.Text.StartsWith("Files Loaded." & vbCrLf & "+++ DONE +++") OrElse Date.Now > until
-                Application.DoEvents()
-            Loop
+            RunChange(form)
 
-            Assert.Equal({"111>111", "222>222", "303>303"}, Grid(form))
-            Assert.Equal({"u0111p1.dds", "u0222p1.dds", "u0303p1.dds"}, Directory.GetFiles(TexDir).Select(AddressOf Path.GetFileName).OrderBy(Function(n) n))
+            Assert.StartsWith("Files Loaded." & vbCrLf & "+++ DONE +++", form.TxtLog.Text)
+            Assert.True(form.BtnChange.Enabled)
+            Assert.Equal({"1101>1101", "111>111", "222>222", "303>303", "5>5"}, Grid(form))
+            Assert.Equal({"u01101p1.dds", "u0111p1.dds", "u0222p1.dds", "u0303p1.dds", "u05p1.dds"}, Directory.GetFiles(TexDir).Select(AddressOf Path.GetFileName).OrderBy(Function(n) n))
+            Assert.Equal("cfg5-5", File.ReadAllText(Path.Combine(TeamDir, "5", "u05p1.bin")))
             Assert.Equal("cfg111-111", File.ReadAllText(Path.Combine(TeamDir, "111", "u0111p1.bin")))
             Assert.Equal("cfg222-222", File.ReadAllText(Path.Combine(TeamDir, "222", "u0222p1.bin")))
             Assert.Equal("cfg303-303", File.ReadAllText(Path.Combine(TeamDir, "303", "u0303p1.bin")))
@@ -67,10 +80,23 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
+    Sub ChangeLogsTheErrorThatStopsIt()
+        ' Swapped IDs: the first rename finds the other team's texture in its way.
+        Using form = LoadKits("101", "202")
+            SetNewID(form, "101", "202")
+            SetNewID(form, "202", "101")
+            RunChange(form)
+
+            Assert.StartsWith("Files Loaded." & vbCrLf & "+++ STOPPED: ", form.TxtLog.Text)
+        End Using
+    End Sub
+
+    <Fact>
     Sub ChangeSkipsUnchangedEmptiedAndNonPositiveIDs()
         Using form = LoadKits("101", "202", "303")
             SetNewID(form, "202", "")
             SetNewID(form, "303", "-33")
+            form.Show()
             form.ProsesUtama()
 
             Assert.Equal({"101", "202", "303"}, Directory.GetDirectories(TeamDir).Select(AddressOf Path.GetFileName).OrderBy(Function(n) n))
