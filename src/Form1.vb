@@ -67,9 +67,9 @@ Public Class Form1
         BtnChange.Enabled = True
     End Sub
     Sub RenTexFiles(old_id As String, new_id As String)
-        Dim ServerFiles As String
+        Dim TexFile As String
         For i = 0 To (TextureList.Count - 1)
-            ServerFiles = TextureList(i)
+            TexFile = TextureList(i)
 
         Next
 
